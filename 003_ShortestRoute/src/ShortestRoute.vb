@@ -21,6 +21,7 @@ Public Class ShortestRoute
         Dim NFix() As Boolean       '最短距離が確定したか
         Dim WMin As Long            '未確定で最も近い地点の地点番号
         Dim WNext As Long           'リンクの先の地点番号
+        Dim GoalNo As Long          '目的地の地点番号
 
         RCnt = 0
         TDist = 0
@@ -39,6 +40,7 @@ Public Class ShortestRoute
         If Not NodeNo.ContainsKey(Start) OrElse Not NodeNo.ContainsKey(Goal) Then Exit Sub
 
         NCnt = NodeNo.Count
+        GoalNo = NodeNo(Goal)
         ReDim NDist(NCnt - 1)
         ReDim NPrev(NCnt - 1)
         ReDim NFix(NCnt - 1)
@@ -60,7 +62,7 @@ Public Class ShortestRoute
             If WMin = -1 Then Exit Sub
 
             NFix(WMin) = True
-            If WMin = NodeNo(Goal) Then Exit Do
+            If WMin = GoalNo Then Exit Do
 
             '確定した地点から出るリンクの先の距離を更新する
             For WCnt = 0 To ACnt - 1
@@ -82,7 +84,7 @@ Public Class ShortestRoute
         Loop
 
         'Goalから直前の地点をたどって地点数を数え，後ろから経路を埋める
-        WNext = NodeNo(Goal)
+        WNext = GoalNo
         Do While WNext <> -1
             RCnt = RCnt + 1
             WNext = NPrev(WNext)
@@ -94,13 +96,13 @@ Public Class ShortestRoute
         Next
 
         ReDim Route(RCnt - 1)
-        WNext = NodeNo(Goal)
+        WNext = GoalNo
         For WCnt = RCnt - 1 To 0 Step -1
             Route(WCnt) = NodeName(WNext)
             WNext = NPrev(WNext)
         Next
 
-        TDist = NDist(NodeNo(Goal))
+        TDist = NDist(GoalNo)
 
     End Sub
 
