@@ -12,8 +12,6 @@ Public Class SRviaOther
         ByVal Way As Boolean, ByVal Start As String, ByVal Goal As String, ByRef WayPoint As String(), ByVal WayPCnt As Long, _
         ByVal WayPFix As Boolean, ByRef Route As String(), ByRef RCnt As Long, ByRef TDist As Long)
 
-        Dim WFixOn As Boolean = True    'WayPFixとの比較用
-
         Dim RtoP As Boolean         'FixRouteFindの成否
         Dim WCnt As Long            '作業内汎用カウンタ（i）
         Dim WCnt2 As Long            '作業内汎用カウンタ（j）
@@ -115,14 +113,14 @@ Public Class SRviaOther
 
         End If
 
-        ' Same reason: FixRouteFind can clear this flag but never sets it.
+        ' FixRouteFind can clear this flag but never sets it, so it starts True.
         RtoP = True
 
         ' Every order of the waypoints is tried, each needing WayPCnt + 1 searches.
         If WayPFix = False Then
 
-            Dim WPNode As Boolean 'いずれかの順列でルートが見つかったか
-            WPNode = False
+            Dim WPFound As Boolean 'いずれかの順列でルートが見つかったか
+            WPFound = False
             WPMRtList = Nothing
             GetPermuList(WayPoint, WayPCnt, WPMRtList, WPMCnt)
 
@@ -130,7 +128,7 @@ Public Class SRviaOther
             Dim WPMTDist As Long = -1 '最短ルートの総移動距離の一時保持（-1は未設定）
 
             If WayPCnt <= 0 Then
-                FixRouteFind(WPNode, Fnode, Tnode, Dist, ACnt, Way, Start, Goal, Route, RCnt, TDist, WayPoint, WayPCnt)
+                FixRouteFind(WPFound, Fnode, Tnode, Dist, ACnt, Way, Start, Goal, Route, RCnt, TDist, WayPoint, WayPCnt)
             Else
 
                 Dim WPM() As String
@@ -171,10 +169,10 @@ Public Class SRviaOther
                                 WMRCnt = WFCalRCnt
                                 WPMTDist = WFCalTDist
                             End If
-                            WPNode = True
+                            WPFound = True
                         Else
                             ' Keeps the no-route state until some order succeeds.
-                            If WPNode = False Then
+                            If WPFound = False Then
                                 WMRCnt = 0
                                 WPMTDist = -1
                             End If
@@ -182,7 +180,7 @@ Public Class SRviaOther
                     Next
                 End If
             End If
-            RtoP = WPNode
+            RtoP = WPFound
             If RtoP = True Then
                 RCnt = WMRCnt
                 TDist = WPMTDist
@@ -193,7 +191,7 @@ Public Class SRviaOther
                 Next
             End If
 
-        ElseIf WayPFix = WFixOn Then
+        ElseIf WayPFix = True Then
 
             FixRouteFind(RtoP, Fnode, Tnode, Dist, ACnt, Way, Start, Goal, Route, RCnt, TDist, WayPoint, WayPCnt)
 
@@ -210,12 +208,12 @@ Public Class SRviaOther
     End Sub
 
     '経由地を指定された順に通るルートを探索します
-    '　Start→WayPoint(0)→…→WayPoint(WaypCnt-1)→Goal の各区間をDijkstra法でつなぎます
+    '　Start→WayPoint(0)→…→WayPoint(WayPCnt-1)→Goal の各区間をDijkstra法でつなぎます
     '　どこかの区間でルートが見つからない場合はCompleteをFalseにして返ります
     Private Sub FixRouteFind(ByRef Complete As Boolean, _
         ByRef Fnode() As String, ByRef Tnode() As String, ByRef Dist() As Long, _
         ACnt As Long, Way As Boolean, ByVal Start As String, ByVal Goal As String, _
-        ByRef Route() As String, ByRef RCnt As Long, ByRef TDist As Long, ByRef WayPoint() As String, ByRef WaypCnt As Long)
+        ByRef Route() As String, ByRef RCnt As Long, ByRef TDist As Long, ByRef WayPoint() As String, ByRef WayPCnt As Long)
 
         Dim WRCnt As Long           '区間ルートの地点数
 
@@ -231,15 +229,15 @@ Public Class SRviaOther
         Dim WTDist As Long = 0      '区間移動距離の一時保持
 
         ' Start, the waypoints and Goal in order, e.g. 2 waypoints give 4 nodes and 3 segments.
-        WNCnt = WaypCnt + 2
-        ReDim WNodes(WaypCnt + 1)
+        WNCnt = WayPCnt + 2
+        ReDim WNodes(WayPCnt + 1)
         WNodes(0) = Start
-        WNodes(WaypCnt + 1) = Goal
+        WNodes(WayPCnt + 1) = Goal
 
         Dim DijkstraF As ShortestRoute.ShortestRoute
 
-        If WaypCnt > 0 Then
-            For WCnt = 0 To WaypCnt - 1
+        If WayPCnt > 0 Then
+            For WCnt = 0 To WayPCnt - 1
                 WNodes(WCnt + 1) = WayPoint(WCnt)
             Next
         End If
