@@ -11,12 +11,12 @@ Public Class Form1
     End Sub
 
     Private Sub Test(ByVal Way As Boolean)
-        Dim nodes As Long
+        Dim links As Long
         If IsNumeric(txtNode.Text) Then
             ' Each point gets five links on average; for example, "12" makes 60 links among points
             ' 0000 to 0011.
-            nodes = CLng(txtNode.Text) * 5
-            If nodes <= 0 Then
+            links = CLng(txtNode.Text) * 5
+            If links <= 0 Then
                 txtNode.Text = ""
                 Return
             End If
@@ -31,33 +31,33 @@ Public Class Form1
         System.Windows.Forms.Application.DoEvents()
 
         Dim i As Integer
-        Dim Direct(nodes - 1) As String
-        Dim Relay(nodes - 1) As String
-        Dim Cost(nodes - 1) As Long
+        Dim Fnode(links - 1) As String
+        Dim Tnode(links - 1) As String
+        Dim Cost(links - 1) As Long
 
-        Dim DirectSym As String
-        Dim RelaySym As String
+        Dim StartSym As String
+        Dim GoalSym As String
 
 
         Dim rnd As New Random
 
 
-        For i = 0 To CInt(nodes - 1)
+        For i = 0 To CInt(links - 1)
             ' The upper bound of Next is exclusive, so point numbers run from 0 to the point count
             ' minus one.
-            Direct(i) = Format(rnd.Next(0, CInt(nodes / 5)), "0000")
-            Relay(i) = Format(rnd.Next(0, CInt(nodes / 5)), "0000")
+            Fnode(i) = Format(rnd.Next(0, CInt(links / 5)), "0000")
+            Tnode(i) = Format(rnd.Next(0, CInt(links / 5)), "0000")
             Cost(i) = rnd.Next(1, 1000)
-            TextBox1.Text = TextBox1.Text & Direct(i) & " - " & Relay(i) & " : " & Format(Cost(i), "##0") & vbCrLf
+            TextBox1.Text = TextBox1.Text & Fnode(i) & " - " & Tnode(i) & " : " & Format(Cost(i), "##0") & vbCrLf
 
         Next
 
 
         ' Start and goal are taken from link ends, so each appears in some link, though both can
         ' be the same point.
-        DirectSym = Direct(rnd.Next(0, CInt(nodes)))
-        RelaySym = Relay(rnd.Next(0, CInt(nodes)))
-        TextBox2.Text = DirectSym & " - " & RelaySym & vbCrLf
+        StartSym = Fnode(rnd.Next(0, CInt(links)))
+        GoalSym = Tnode(rnd.Next(0, CInt(links)))
+        TextBox2.Text = StartSym & " - " & GoalSym & vbCrLf
 
         '-----------------------
         Dim Rly() As String, NoRly As Long
@@ -66,38 +66,38 @@ Public Class Form1
         NoRly = 3
         ' Use three relays only with at least three points, one with two, and none with a single
         ' point.
-        If NoRly > nodes / 5 Then
+        If NoRly > links / 5 Then
             NoRly = 1
-            If nodes <= 5 Then
+            If links <= 5 Then
                 NoRly = 0
             End If
         End If
         If NoRly > 0 Then
             ReDim Rly(NoRly - 1)
             For i = 0 To CInt(NoRly - 1)
-                Rly(i) = Relay(rnd.Next(0, CInt(nodes)))
+                Rly(i) = Tnode(rnd.Next(0, CInt(links)))
                 TextBox3.Text = TextBox3.Text & Rly(i) & vbCrLf
             Next
 
         End If
 
         MsgBox("最短ルート検索開始")
-        Dim lf() As String = Nothing
+        Dim Route() As String = Nothing
         Dim SR As New SRviaOther.SRviaOther
-        Dim total As Long
-        Dim totalsc As Long
-        SR.SRVRouteFind(Direct, Relay, Cost, nodes, Way, DirectSym, RelaySym, Rly, NoRly, CheckBox1.Checked, lf, total, totalsc)
+        Dim RCnt As Long
+        Dim TDist As Long
+        SR.SRVRouteFind(Fnode, Tnode, Cost, links, Way, StartSym, GoalSym, Rly, NoRly, CheckBox1.Checked, Route, RCnt, TDist)
 
 
         With TextBox2
-            ' total is the number of route lines in lf; zero means no route.
-            If total > 0 Then
-                For i = 0 To CInt(total - 1)
-                    .Text = .Text & lf(i) & vbCrLf
+            ' RCnt is the number of route lines in Route; zero means no route.
+            If RCnt > 0 Then
+                For i = 0 To CInt(RCnt - 1)
+                    .Text = .Text & Route(i) & vbCrLf
 
                 Next
 
-                .Text = .Text & "TOTAL=" & totalsc.ToString
+                .Text = .Text & "TOTAL=" & TDist.ToString
             Else
                 .Text = .Text & "There is no route to Goal."
             End If
